@@ -222,6 +222,7 @@ Module Module1
         ' When the first four bytes read as this Integer, the file is converted in place through a
         ' temporary file.
         If i = 1112691524 Then
+            FileClose(1)
             srf.GridConvert(GridName1, GridName1 & ".tmp", CType(1, Surfer.SrfGridFormat))
             Kill(GridName1)
             Rename(GridName1 & ".tmp", GridName1)
@@ -235,7 +236,7 @@ Module Module1
             If (Chr(b1) & Chr(b2) & Chr(b3) & Chr(b4)) <> "DSBB" Then
 
                 If (Chr(b1) & Chr(b2) & Chr(b3) & Chr(b4)) = "DSAA" Then
-
+                    FileClose(1)
                     srf.GridConvert(GridName1, GridName1 & ".tmp", CType(1, Surfer.SrfGridFormat))
                     Kill(GridName1)
                     Rename(GridName1 & ".tmp", GridName1)
