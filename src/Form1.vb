@@ -25,16 +25,15 @@ Public Class Form1
     Private Sub btnConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConvert.Click
         SaveFileDialog1.Filter = "Surfer Grid (.grd) | *.grd" 'Set filter as grid (could be anything)
 
-        ' The drawing name swaps ".grd" for ".tif" case-sensitively, so "C:\maps\a.grd" gives
-        ' "C:\maps\a.tif", but a name typed as "a.GRD" is left unchanged.
+        ' The drawing name swaps ".grd" for ".tif" in any case, so "C:\maps\a.GRD" gives
+        ' "C:\maps\a.tif".
         If SaveFileDialog1.ShowDialog = DialogResult.OK Then
             'Get filename from save dialog
             GridName1 = SaveFileDialog1.FileName
             'Set drawing name same as grid name but different extension
-            DrawingName = Replace(GridName1, ".grd", ".tif")
+            DrawingName = Replace(GridName1, ".grd", ".tif", , , CompareMethod.Text)
             'Export drawing and convert to grid
-            ExportDrawing()
-            ConvertDrawing()
+            If ExportDrawing() Then ConvertDrawing()
         End If
     End Sub
 

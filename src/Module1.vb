@@ -32,24 +32,26 @@ Module Module1
     End Sub
 
 
-    Public Sub ExportDrawing()
+    Public Function ExportDrawing() As Boolean
 
         Try
             Mainform.sbrMain.Text = "Exporting drawing..."
             doc = srf.ActiveDocument
 
             doc.export(DrawingName, True, "Defaults=1,ForgetOptions=1,HDPI=100,VDPI=100,ColorDepth=24,DitherType=2,QuantizeType=0") ' filename, avoid dialogs, options
+            Return True
 
 
         Catch
             MsgBox("Error exporting drawing")
+            Return False
 
         Finally
             Mainform.sbrMain.Text = ""
         End Try
 
 
-    End Sub
+    End Function
 
     Public Sub ConvertDrawing()
 
@@ -211,8 +213,9 @@ Module Module1
 
     End Sub
 
-    Public Sub CheckGrid()
+    Public Function CheckGrid() As Boolean
 
+        CheckGrid = True
         FileOpen(1, GridName1, OpenMode.Binary, OpenAccess.ReadWrite, OpenShare.Default)
 
         '******************************************
@@ -243,6 +246,7 @@ Module Module1
 
                 Else
                     MsgBox("Not a Golden Software grid format")
+                    CheckGrid = False
 
                 End If
 
@@ -252,7 +256,7 @@ Module Module1
         FileClose()
 
 
-    End Sub
+    End Function
 
     '///////////////////////BLANK A GRID////////////////////////
     Public Sub GridBlank(ByVal blanking As Byte)

@@ -39,7 +39,7 @@ Public Class frmBlank
             Mainform.sbrMain.Text = "Blanking edge nodes..."
 
             'first need to ensure that grid is an array
-            CheckGrid()
+            If Not CheckGrid() Then Exit Sub
             'specify whether to use measured as center, or to use active cells around
             If opt1.Checked = blnRes Then
                 'use measured at edges

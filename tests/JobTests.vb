@@ -36,6 +36,7 @@ Public Class JobTests
         Assert.Equal({0, 2, 0, 1, 0, 16777215.0}, grid.Bounds)
         Assert.Equal({0, 16777215, 8421504, 255, 65280, 16711680.0F}, grid.Cells)
         Assert.False(File.Exists(DrawingName))
+        Assert.Equal(grid.Cells, ReadGrid(ConvertedDrawing("Capitals.GRD")).Cells)
     End Sub
 
     <Fact>
@@ -99,8 +100,19 @@ Public Class JobTests
         Assert.Equal({Blank, 5, Blank, 2.5F, Blank, 1}, grid.Cells)
     End Sub
 
-    ''' <summary>Converts a 3x2 drawing of six colours, as Convert does with out.grd.</summary>
-    Private Function ConvertedDrawing() As String
+    <Fact>
+    Public Sub BlankLeavesAFileThatIsNoGridUnchanged()
+        GridName1 = Path.Combine(Folder, "notes.grd")
+        File.WriteAllText(GridName1, "notes" & vbLf & vbLf & vbLf)
+
+        PressEnterInNextDialog()
+        ClickOK(Sub(f) f.opt2.Checked = True)
+
+        Assert.Equal("notes" & vbLf & vbLf & vbLf, File.ReadAllText(GridName1))
+    End Sub
+
+    ''' <summary>Converts a 3x2 drawing of six colours with the Convert button, answering its dialog with the name.</summary>
+    Private Function ConvertedDrawing(Optional name As String = "out.grd") As String
         Dim image = Path.Combine(Folder, "plot.png")
         Using drawing As New Bitmap(3, 2)
             drawing.SetPixel(0, 0, Color.Red) : drawing.SetPixel(1, 0, Color.Lime) : drawing.SetPixel(2, 0, Color.Blue)
@@ -108,12 +120,21 @@ Public Class JobTests
             drawing.Save(image, Imaging.ImageFormat.Png)
         End Using
         Environment.SetEnvironmentVariable("SURFER_PLOT_IMAGE", image)
-        GridName1 = Path.Combine(Folder, "out.grd")
-        DrawingName = Replace(GridName1, ".grd", ".tif")
-        ExportDrawing()
-        ConvertDrawing()
+        Mainform.SaveFileDialog1.FileName = Path.Combine(Folder, name)
+        PressEnterInNextDialog()
+        Mainform.btnConvert.PerformClick()
         Return GridName1
     End Function
+
+    ''' <summary>Clicks the default button of the dialog that opens next, as a user pressing Enter does.</summary>
+    Private Sub PressEnterInNextDialog()
+        Dim answer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    answer.Stop()
+                                    Windows.Forms.Application.OpenForms.OfType(Of Windows.Forms.Form).Last().AcceptButton.PerformClick()
+                                End Sub
+        answer.Start()
+    End Sub
 
     Private Function WriteDsaa(name As String, cols As Integer, rows As Integer, x As String, y As String, cells As IEnumerable(Of Integer)) As String
         name = Path.Combine(Folder, name)
