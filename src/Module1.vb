@@ -263,7 +263,7 @@ Module Module1
 
         Dim r As Integer
         Dim c As Integer
-        Dim placeholder As Single = 1.701410009187828 * (10 ^ 38)
+        Dim placeholder As Single = 1.70141E+38
         Dim CellVal() As Single
         Dim xdim As Short
         Dim ydim As Short
