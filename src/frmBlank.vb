@@ -18,7 +18,6 @@ Public Class frmBlank
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Stays 0 if neither option is checked.
         Dim method As Byte
-        Dim blnRes As Boolean = True
 
         ' Hide rather than Close keeps the form and its entered values for the next showing.
         Me.Hide()
@@ -41,10 +40,10 @@ Public Class frmBlank
             'first need to ensure that grid is an array
             If Not CheckGrid() Then Exit Sub
             'specify whether to use measured as center, or to use active cells around
-            If opt1.Checked = blnRes Then
+            If opt1.Checked Then
                 'use measured at edges
                 method = 1
-            ElseIf opt2.Checked = blnRes Then
+            ElseIf opt2.Checked Then
                 'use active cells at edge
                 method = 2
             End If
