@@ -65,7 +65,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub btnBlank_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlank.Click
+    Private Sub btnBlank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBlank.Click
         'Select file for blanking
         OpenFileDialog1.Title = "Choose grid to blank edge nodes"
         ' The filter is not set here, so whichever filter an earlier use of this dialog left
